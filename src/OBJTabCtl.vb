@@ -992,11 +992,11 @@ Inherits CLMManageObject
         strideR = 4
 
         For j = 0 To height - 1 'vertical
-            ptrByte = New IntPtr(Scan0S.ToInt32() + j * stride)
+            ptrByte = New IntPtr(Scan0S.ToInt64() + j * stride)
             For i = 0 To width - 1 ' horizontal
                 ' la position x est verifie a chaque fois par rapport a bitmapshape
 
-                ptrByteSafe = New IntPtr(ptrByte.ToInt32() + i * strideR)
+                ptrByteSafe = New IntPtr(ptrByte.ToInt64() + i * strideR)
 
                 ' Byte 3 of each 4-byte pixel is alpha; in memory the order is B, G, R, A, as the
                 ' writes below use.
@@ -1012,8 +1012,8 @@ Inherits CLMManageObject
                             If ktemp >= height Then
                                 ' bas invalide
                             Else
-                                ptrByteK = New IntPtr(Scan0S.ToInt32() + ktemp * stride)
-                                ptrBytep = New IntPtr(Scan0Sp.ToInt32() + ktemp * stride)
+                                ptrByteK = New IntPtr(Scan0S.ToInt64() + ktemp * stride)
+                                ptrBytep = New IntPtr(Scan0Sp.ToInt64() + ktemp * stride)
                                 For ii = -innerl To innerl 'horizontal dans le blur
                                     If jj = 0 And ii = 0 Then
                                     Else
@@ -1026,14 +1026,14 @@ Inherits CLMManageObject
                                             Else
                                                 ' A failure on one pixel skips only that pixel.
                                                 Try
-                                                    ptrByteSafe = New IntPtr(ptrBytep.ToInt32() + ktemp * strideR) ' pour bitmapShape
+                                                    ptrByteSafe = New IntPtr(ptrBytep.ToInt64() + ktemp * strideR) ' pour bitmapShape
                                                     valByteShape = Marshal.ReadByte(ptrByteSafe, 3)
                                                     ' Pixels under the unshifted shape stay empty, so
                                                     ' the shadow never shows through the object.
                                                     If valByteShape = Ashadow Then
                                                         ' on ne touche pas au cadre
                                                     Else
-                                                        ptrByteSafe = New IntPtr(ptrByteK.ToInt32() + ktemp * strideR)
+                                                        ptrByteSafe = New IntPtr(ptrByteK.ToInt64() + ktemp * strideR)
                                                         valByteShadow = Marshal.ReadByte(ptrByteSafe, 3)
                                                         If valByteShadow = Ashadow Then
                                                             ' on ne touche pas au cadre

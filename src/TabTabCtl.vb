@@ -33,6 +33,36 @@ Partial Public Class TabTabCtl
 
     Private Shared s_fonts As New Collection
 
+    Public Sub New(ByVal objmanage As OBJTabCtl, ByVal obj As LMHypKernelWrp10.CLMObject)
+        InitializeComponent()
+        m_tabctl = objmanage
+        m_objwrp = obj
+    End Sub
+
+    ''' <summary>
+    ''' Binds the panel to m_objwrp's kernel, lists the installed font families once for every
+    ''' panel, then fills the controls from m_tabctl.
+    ''' </summary>
+    Public Sub Init()
+        m_objwrp.GetKernel(m_kernel)
+        m_kernelmanage = New KernManage.CKernelManage
+        ResMan = New System.Resources.ResourceManager("LMTabCtl.strings", Me.GetType().Assembly)
+
+        If s_fonts.Count = 0 Then
+            For Each family As System.Drawing.FontFamily In System.Drawing.FontFamily.Families
+                s_fonts.Add(family.Name)
+            Next
+        End If
+        If cboFontFace.Items.Count = 0 Then
+            For Each strFont As String In s_fonts
+                cboFontFace.Items.Add(strFont)
+            Next
+        End If
+
+        FillTabCtlTab()
+        m_blnInitDone = True
+    End Sub
+
 
     Public Sub Reset(ByVal objmanage As OBJTabCtl, ByVal obj As LMHypKernelWrp10.CLMObject)
         ' The handlers return early while m_blnInitDone is False. Clearing it before rebinding
