@@ -598,9 +598,9 @@ Inherits CLMManageObject
         Dim destrect As Rectangle
         Dim e As Integer
 
-        filetop = fileinfo.DirectoryName & "\" & fileinfo.Name.Substring(0, fileinfo.Name.Length - fileinfo.Extension.Length) & "Top" & fileinfo.Extension
-        filemiddle = fileinfo.DirectoryName & "\" & fileinfo.Name.Substring(0, fileinfo.Name.Length - fileinfo.Extension.Length) & "Middle" & fileinfo.Extension
-        filebottom = fileinfo.DirectoryName & "\" & fileinfo.Name.Substring(0, fileinfo.Name.Length - fileinfo.Extension.Length) & "Bottom" & fileinfo.Extension
+        filetop = fileinfo.DirectoryName & IO.Path.DirectorySeparatorChar & fileinfo.Name.Substring(0, fileinfo.Name.Length - fileinfo.Extension.Length) & "Top" & fileinfo.Extension
+        filemiddle = fileinfo.DirectoryName & IO.Path.DirectorySeparatorChar & fileinfo.Name.Substring(0, fileinfo.Name.Length - fileinfo.Extension.Length) & "Middle" & fileinfo.Extension
+        filebottom = fileinfo.DirectoryName & IO.Path.DirectorySeparatorChar & fileinfo.Name.Substring(0, fileinfo.Name.Length - fileinfo.Extension.Length) & "Bottom" & fileinfo.Extension
 
         e = m_Elevation * Math.Sin(m_LightAngle * 2 * 3.14159 / 360)
 
