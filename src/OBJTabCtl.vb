@@ -326,7 +326,9 @@ Inherits CLMManageObject
         m_ListLoadOlTab.Clear()
         inActivate = False
 
-        ' The first new canvas becomes the visible tab.
+        ' The first new canvas becomes the visible tab. Hiding it first keeps selectTab from
+        ' returning early, as in AddNewTab.
+        m_kernel.SetEditVisibleStateToObject(colcanvas.Item(1), 0)
         selectTab(colcanvas.Item(1))
 
         m_kernel.RaiseEventObjectMoved(-1)
@@ -396,11 +398,11 @@ Inherits CLMManageObject
                 fio.LoadStringW(tabm.title)
                 tabs.Add(tabm)
 
-                ' A path with "://" is kept as it is; any other path is made absolute. Paths are
-                ' queued for OnActivated.
+                ' A path with "://" and the "NULL" that Save writes are kept as they are; any other
+                ' path is made absolute. Paths are queued for OnActivated.
                 fio.LoadStringW(strApp)
 
-                If strApp.Contains("://") Then
+                If strApp.Contains("://") Or strApp = "NULL" Then
                 Else
                     strApp = m_kernel.FileToAbsolutePath(strApp)
                 End If
@@ -432,7 +434,8 @@ Inherits CLMManageObject
             m_logfont.lfClipPrecision = CInt(res(10))
             m_logfont.lfQuality = CInt(res(11))
             m_logfont.lfPitchAndFamily = CInt(res(12))
-            m_logfont.lfFaceName = res(13)
+            ' The face name is the rest of the line, since it may hold spaces.
+            m_logfont.lfFaceName = String.Join(" ", res, 13, res.Length - 13)
 
             fio.LoadStringW(m_fontColor)
 

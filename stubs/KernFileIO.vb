@@ -9,7 +9,7 @@ Namespace KernFileIO
 
         Public Sub New(ByVal strFile As String, ByVal blnWrite As Boolean)
             If blnWrite Then
-                m_writer = New IO.StreamWriter(strFile, False, Text.Encoding.UTF8)
+                m_writer = New IO.StreamWriter(strFile, False, New Text.UTF8Encoding(False))
             Else
                 m_reader = New IO.StreamReader(strFile, Text.Encoding.UTF8)
             End If

@@ -150,7 +150,7 @@ Public Class DrawTests
     Public Sub SplitImageWritesTheThreeStripsIntoTheFolder()
         Dim kernel As CLMKernel = Nothing
         Dim tabctl As OBJTabCtl = NewTabCtl(kernel)
-        Dim site As String = IO.Path.Combine(IO.Path.GetTempPath(), "lmtabctl-split-" & Guid.NewGuid().ToString("N"))
+        Dim site As String = TempFolder()
         Dim folder As String = IO.Path.Combine(site, "img")
         IO.Directory.CreateDirectory(folder)
         kernel.m_strSiteFolder = site

@@ -1,14 +1,9 @@
-''' <summary>Makes a tab control the way the host does: a kernel object, its OBJTabCtl, Init.</summary>
+''' <summary>A tab control made the way the example (the host's part) makes it.</summary>
 Public Module TestHost
-    Public Function NewTabCtl(ByRef kernel As CLMKernel, Optional ByVal blnAddTabs As Boolean = True) As OBJTabCtl
+    Public Function NewTabCtl(ByRef kernel As CLMKernel, Optional ByVal blnInsert As Boolean = True) As OBJTabCtl
         If kernel Is Nothing Then kernel = New CLMKernel
-        Dim objet As CLMObject = Nothing
-        kernel.GetObjectFromName(kernel.AddObjectNoDlgDim0("LMTabCtl"), objet)
-        Dim tabctl As New OBJTabCtl
-        objet.m_manage = tabctl
-        tabctl.Init(objet)
-        tabctl.GetDefaultWH(objet.w, objet.h)
-        If blnAddTabs Then tabctl.AddNewTab()
+        Dim tabctl As OBJTabCtl = TabCtlHost.CreateTabCtl(kernel)
+        If blnInsert Then TabCtlHost.InsertTabCtl(tabctl)
         Return tabctl
     End Function
 
@@ -16,5 +11,11 @@ Public Module TestHost
         Dim names() As String = Nothing
         tabctl.m_objectwrp.GetChildsName(names)
         Return names
+    End Function
+
+    Public Function TempFolder() As String
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "lmtabctl-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(folder)
+        Return folder
     End Function
 End Module
