@@ -817,8 +817,9 @@ Partial Public Class TabTabCtl
         End If
 
         If e.KeyCode = Windows.Forms.Keys.Enter Then
-            ' Clearing the active control takes focus from the box, which runs txtTitle_LostFocus
-            ' and commits the title.
+            ' Enter commits through the same path as leaving the box; a LostFocus run that follows
+            ' finds the title unchanged.
+            Call txtTitle_LostFocus(Nothing, Nothing)
             Me.ActiveControl = Nothing
         End If
         If e.KeyCode = Windows.Forms.Keys.Escape Then

@@ -170,8 +170,7 @@ Public Class PanelTests
 
         list.SelectedIndex = 3
         Assert.Equal(Children(tabctl)(3), tabctl.getSelectedTabName())
-        title.Text = "News"
-        Fire(title, "OnLostFocus", EventArgs.Empty)
+        TypeInto(title, "News", Keys.Enter)
         Assert.Equal("News", CType(tabctl.tabs(3), CTab).title)
         AssertMatched(kernel, tabctl)
 
