@@ -13,7 +13,6 @@ Namespace LMHypKernelWrp10
         Public m_selection As New List(Of String)
         ''' <summary>Names of the objects pushed for undo, oldest first.</summary>
         Public m_undo As New List(Of String)
-        Public m_undoMarks As Integer = 0
         ''' <summary>Folder that page paths are relative to.</summary>
         Public m_strSiteFolder As String = Environment.CurrentDirectory
 
@@ -148,11 +147,9 @@ Namespace LMHypKernelWrp10
         End Sub
 
         Public Sub UndoPropertyMarkBegin(ByVal blnFlag As Boolean)
-            m_undoMarks = m_undoMarks + 1
         End Sub
 
         Public Sub UndoPropertyMarkEnd(ByVal blnFlag As Boolean)
-            m_undoMarks = m_undoMarks - 1
         End Sub
 
         Public Sub PushUndoModifyObject(ByVal objet As CLMObject, ByVal blnFlag As Boolean)
