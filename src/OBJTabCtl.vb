@@ -275,7 +275,9 @@ Inherits CLMManageObject
             objectnamet = m_kernel.AddObjectNoDlgDim0("LMCanvas")
             m_kernel.GetObjectFromName(objectnamet, objet)
             If objet Is Nothing Then
+                m_ListLoadOlTab.Clear()
                 inActivate = False
+                m_kernel.UndoStart()
                 Return False
             End If
             colcanvas.Add(objectnamet)
@@ -304,7 +306,9 @@ Inherits CLMManageObject
 
             Dim objifr As OBJIFrame = mng.GetManageObjectFromName(m_kernel, objectnamei)
             If objifr Is Nothing Then
+                m_ListLoadOlTab.Clear()
                 inActivate = False
+                m_kernel.UndoStart()
                 Return False
             End If
 
@@ -577,7 +581,9 @@ Inherits CLMManageObject
             Else
                 graf.DrawString(tabm.title, drawFont, txtBrush, xi + tabm.butoffset + tabm.titleoffsetx, yi + tabm.titleoffsety)
             End If
+            txtBrush.Dispose()
         Next
+        drawFont.Dispose()
 
     End Sub
 
@@ -623,6 +629,8 @@ Inherits CLMManageObject
             bmp.Save(filetop)
         Catch ex As Exception
         End Try
+        g.Dispose()
+        bmp.Dispose()
 
         ' The middle strip is 2 pixels high, taken from y htop + e.
         hmiddle = 2
@@ -637,6 +645,8 @@ Inherits CLMManageObject
             bmp.Save(filemiddle)
         Catch ex As Exception
         End Try
+        g.Dispose()
+        bmp.Dispose()
 
         bmp = New Bitmap(w, hbottom, PixelFormat.Format32bppArgb)
 
@@ -649,6 +659,8 @@ Inherits CLMManageObject
             bmp.Save(filebottom)
         Catch ex As Exception
         End Try
+        g.Dispose()
+        bmp.Dispose()
 
         filetop = m_kernel.FileToRelatifPathWeb(filetop)
         filemiddle = m_kernel.FileToRelatifPathWeb(filemiddle)
@@ -946,7 +958,7 @@ Inherits CLMManageObject
         height = bitmapShadow.Height()
 
         rect = New Rectangle(0, 0, width, height)
-        bitmapDataShadow = bitmapShadow.LockBits(rect, ImageLockMode.WriteOnly, PixelFormat.Format32bppArgb)
+        bitmapDataShadow = bitmapShadow.LockBits(rect, ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
 
         Scan0S = bitmapDataShadow.Scan0()
 
@@ -1150,10 +1162,14 @@ Inherits CLMManageObject
         ' Blur runs after the punch-out because its seeds are the pixels left in bmp with alpha
         ' col.A.
         Blur(bmpS, bmp, valblur, col.A, col.R(), col.G(), col.B())
+        graph2.Dispose()
+        bmpS.Dispose()
+        graph.Dispose()
 
         graph = Graphics.FromImage(bmp2)
         graph.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
         graph.DrawImage(bmp, 0, 0)
+        bmp.Dispose()
 
         ' A transparent border colour reaches here as thick 0, so no frame is filled.
         If thick > 0 Then
@@ -1271,8 +1287,12 @@ Inherits CLMManageObject
                 End If
 
             Next i
+            drawFont.Dispose()
 
         End If
+        graph.Dispose()
+        br.Dispose()
+        br2.Dispose()
 
         Return bmp2
     End Function
@@ -1500,6 +1520,9 @@ Inherits CLMManageObject
 
         brushFrame = New SolidBrush(br2)
         bmp2 = BuildObjectPathAndShadow(pathShape, pathInner, pathInnerTrans, wi, hi, elaisonx, elaisony, cola, p_ShadowBlur, brushFrame, brushBody, True, bodyy, p_HeaderHeight, brushHeader, strb, forweb)
+        brushFrame.Dispose()
+        brushBody.Dispose()
+        brushHeader.Dispose()
 
         Return bmp2
     End Function

@@ -505,6 +505,7 @@ Partial Public Class TabTabCtl
         Dim cobjet As LMHypKernelWrp10.CLMObject
         m_kernel.GetObjectFromName(name, cobjet)
         If cobjet Is Nothing Then
+            m_kernel.UndoPropertyMarkEnd(False)
             Exit Sub
         End If
 
