@@ -537,15 +537,15 @@ Inherits CLMManageObject
         Dim drawFont As Font
         Dim drawStyle As FontStyle
         Dim windc As IntPtr = Me.GetDC(System.IntPtr.Zero)
-        Dim lfHeight As Integer = Me.GetDeviceCaps(windc, LOGPIXELSY)
+        Dim LogicalY As Integer = Me.GetDeviceCaps(windc, LOGPIXELSY)
         Dim FontPointSize As Double
-        Dim tabm As CTab, tabs2Width As Integer
+        Dim tabm As CTab, titlesWidth As Integer
 
         Me.ReleaseDC(System.IntPtr.Zero, windc)
 
         ' lfHeight is negative for a character height. At 96 DPI, -19 gives 19 * 72 / 96 = 14.25,
         ' rounded down to a multiple of 0.5: 14.
-        FontPointSize = -(m_logfont.lfHeight * 72 / lfHeight)
+        FontPointSize = -(m_logfont.lfHeight * 72 / LogicalY)
         FontPointSize = FontPointSize - (FontPointSize Mod 0.5)
 
         drawStyle = FontStyle.Regular
@@ -557,11 +557,11 @@ Inherits CLMManageObject
 
         drawFont = New Font(m_logfont.lfFaceName, FontPointSize, drawStyle, GraphicsUnit.Pixel)
 
-        tabs2Width = 0
+        titlesWidth = 0
 
         For Each tabm In tabs
             tabm.CalcTitleWidth(graf, drawFont)
-            tabs2Width = tabs2Width + tabm.titlemetrics.Width
+            titlesWidth = titlesWidth + tabm.titlemetrics.Width
         Next
 
         j = Me.getSelectedTabIndex()
@@ -924,8 +924,7 @@ Inherits CLMManageObject
     End Sub
 
     Public Overrides Sub GetDefaultWH(ByRef w As Integer, ByRef h As Integer)
-        ' Default size is 500 by 400; FW_MEDIUM has the value 500.
-        w = FW_MEDIUM
+        w = 500
         h = 400
     End Sub
 
@@ -1199,17 +1198,17 @@ Inherits CLMManageObject
 
         Dim FontPointSize As Double
         Dim hDC As IntPtr
-        Dim lfHeight As Integer
+        Dim LogicalY As Integer
         Dim drawStyle As FontStyle
 
         Dim drawFont As Font
-        Dim tabm As CTab, tabs2Width As Integer
+        Dim tabm As CTab, titlesWidth As Integer
 
         If (tabs.Count > 0) Then
             hDC = Me.GetDC(System.IntPtr.Zero)
-            lfHeight = Me.GetDeviceCaps(hDC, LOGPIXELSY)
+            LogicalY = Me.GetDeviceCaps(hDC, LOGPIXELSY)
             Me.ReleaseDC(System.IntPtr.Zero, hDC)
-            FontPointSize = -(m_logfont.lfHeight * 72 / lfHeight)
+            FontPointSize = -(m_logfont.lfHeight * 72 / LogicalY)
             FontPointSize = FontPointSize - (FontPointSize Mod 0.5)
             drawStyle = FontStyle.Regular
             If (m_logfont.lfItalic <> 0) Then drawStyle = drawStyle Or FontStyle.Italic
@@ -1226,11 +1225,11 @@ Inherits CLMManageObject
                 Catch
                 End Try
             End Try
-            tabs2Width = 0
+            titlesWidth = 0
 
             For Each tabm In tabs
                 tabm.CalcTitleWidth(graph, drawFont)
-                tabs2Width = tabs2Width + tabm.titlemetrics.Width
+                titlesWidth = titlesWidth + tabm.titlemetrics.Width
             Next
 
             Dim stroffset As Integer
@@ -1254,7 +1253,7 @@ Inherits CLMManageObject
                         ' Content sizing: each tab gets its title width plus an equal share of
                         ' what is left. With titles 40, 60 and 50 and the same values, the share
                         ' is (500 - 150 - 4 - 14) / 3 = 110.67.
-                        tabm.butwidth = tabm.titlemetrics.Width + ((w - tabs2Width - (tabs.Count + 1) * m_BorderThickness - m_Elevation) / tabs.Count)
+                        tabm.butwidth = tabm.titlemetrics.Width + ((w - titlesWidth - (tabs.Count + 1) * m_BorderThickness - m_Elevation) / tabs.Count)
                 End Select
                 ' Tabs sit side by side from the left border, each followed by a separator as wide
                 ' as the border.
@@ -1405,7 +1404,7 @@ Inherits CLMManageObject
     ''' place the canvases.
     ''' </summary>
     Private Function Calcul(ByVal xi As Integer, ByVal yi As Integer, ByVal wi As Integer, ByVal hi As Integer, ByVal p_ShapeRoundness As Integer, ByVal p_BorderThickness As Integer, ByVal p_BorderColor As String, ByVal p_ShadowColor As String, ByVal p_BodyGradientColor1 As String, ByVal p_BodyGradientColor2 As String, ByVal p_BodyGradientStyle As Integer, ByVal p_LightAngle As Integer, ByVal p_Elevation As Integer, ByVal p_ShadowBlur As Integer, ByVal p_HeaderHeight As Integer, ByVal p_HeaderGradientStyle As Integer, ByVal p_HeaderGradientColor1 As String, ByVal p_HeaderGradientColor2 As String, ByVal forweb As Boolean) As Bitmap
-        Dim elaisonx As Integer, elaisony As Integer
+        Dim shadowOffsetX As Integer, shadowOffsetY As Integer
         Dim frx As Integer, fry As Integer
         Dim frw As Integer, frh As Integer
 
@@ -1413,30 +1412,30 @@ Inherits CLMManageObject
         Dim a1, r1, g1, b1 As Integer
         Dim a2, r2, g2, b2 As Integer
         Dim palIndex As Integer
-        Dim br2 As Color
+        Dim colBorder As Color
 
         ' Shadow offset from light angle and elevation. For 135 degrees and elevation 14: x = -14
         ' * cos(135°) = 9.9 and y = 14 * sin(135°) = 9.9, both 10 after conversion, so the shadow
         ' falls right and down.
-        elaisonx = ((0 - p_Elevation) * Math.Cos(p_LightAngle * 2 * 3.14159 / 360))
-        elaisony = p_Elevation * Math.Sin(p_LightAngle * 2 * 3.14159 / 360)
+        shadowOffsetX = ((0 - p_Elevation) * Math.Cos(p_LightAngle * 2 * 3.14159 / 360))
+        shadowOffsetY = p_Elevation * Math.Sin(p_LightAngle * 2 * 3.14159 / 360)
 
         ' The frame gives up the offset on the side where the shadow falls. A negative offset
         ' moves the frame right or down so the shadow can fall left or up.
-        If elaisonx >= 0 Then
-            frw = wi - elaisonx
+        If shadowOffsetX >= 0 Then
+            frw = wi - shadowOffsetX
             frx = xi
         Else
-            frw = wi + elaisonx
-            frx = xi - elaisonx
+            frw = wi + shadowOffsetX
+            frx = xi - shadowOffsetX
         End If
 
-        If elaisony >= 0 Then
-            frh = hi - elaisony
+        If shadowOffsetY >= 0 Then
+            frh = hi - shadowOffsetY
             fry = yi
         Else
-            frh = hi + elaisony
-            fry = yi - elaisony
+            frh = hi + shadowOffsetY
+            fry = yi - shadowOffsetY
         End If
 
         ' Half the blur is also kept free. Blur 5 takes 2.5 + 0.5 = 3 pixels; a 500 wide control
@@ -1449,7 +1448,7 @@ Inherits CLMManageObject
         ' Palette alpha comes as 0 to 1 and is scaled to 0 to 255.
         a1 = adouble * 255
 
-        br2 = Color.FromArgb(a1, r1, g1, b1)
+        colBorder = Color.FromArgb(a1, r1, g1, b1)
 
         Dim strb As Integer
         strb = p_BorderThickness
@@ -1510,16 +1509,16 @@ Inherits CLMManageObject
         ' The header gradient spans only the header band, not the body height.
         brushHeader = GetBrush(p_HeaderGradientStyle, col1h, col2h, bodyx, bodyy, bodyw + 1, p_HeaderHeight + 1)
 
-        Dim cola As Color
+        Dim colShadow As Color
         m_kernel.FindColorInPalette(p_ShadowColor, adouble, r2, g2, b2, palIndex, -1)
         a2 = adouble * 255
 
-        cola = Color.FromArgb(a2, r2, g2, b2)
+        colShadow = Color.FromArgb(a2, r2, g2, b2)
 
         Dim bmp2 As Bitmap
 
-        brushFrame = New SolidBrush(br2)
-        bmp2 = BuildObjectPathAndShadow(pathShape, pathInner, pathInnerTrans, wi, hi, elaisonx, elaisony, cola, p_ShadowBlur, brushFrame, brushBody, True, bodyy, p_HeaderHeight, brushHeader, strb, forweb)
+        brushFrame = New SolidBrush(colBorder)
+        bmp2 = BuildObjectPathAndShadow(pathShape, pathInner, pathInnerTrans, wi, hi, shadowOffsetX, shadowOffsetY, colShadow, p_ShadowBlur, brushFrame, brushBody, True, bodyy, p_HeaderHeight, brushHeader, strb, forweb)
         brushFrame.Dispose()
         brushBody.Dispose()
         brushHeader.Dispose()
@@ -1537,7 +1536,7 @@ Inherits CLMManageObject
 
         Dim first As String = Nothing
         Dim canvasname As String
-        Dim ottd As OBJCanvas
+        Dim objcanvas As OBJCanvas
         Dim tab As CTab
 
         For i As Integer = 0 To 2
@@ -1549,10 +1548,10 @@ Inherits CLMManageObject
             m_objectwrp.AddChild(canvasname)
             objet.Lock = True
 
-            ottd = Nothing
-            ottd = m_kernelmanage.GetManageObjectFromName(m_kernel, canvasname)
+            objcanvas = Nothing
+            objcanvas = m_kernelmanage.GetManageObjectFromName(m_kernel, canvasname)
 
-            ottd.m_BackgroundColor1 = "ARGB:00FFFFFF"
+            objcanvas.m_BackgroundColor1 = "ARGB:00FFFFFF"
 
             tab = New CTab
 
