@@ -161,11 +161,11 @@ Partial Public Class TabTabCtl
         ' These strings and indexes must match ComboSrolling_SelectedIndexChanged and the item
         ' order of ComboSrolling. An unknown value shows as index 1, the same as "no".
         Select Case m_tabctl.m_scrolling
-            Case "yes" : ComboSrolling.SelectedIndex = 0
-            Case "no" : ComboSrolling.SelectedIndex = 1
-            Case "autoh" : ComboSrolling.SelectedIndex = 2
-            Case "autov" : ComboSrolling.SelectedIndex = 3
-            Case "autob" : ComboSrolling.SelectedIndex = 4
+            Case OBJTabCtl.settingYes : ComboSrolling.SelectedIndex = 0
+            Case OBJTabCtl.settingNo : ComboSrolling.SelectedIndex = 1
+            Case OBJTabCtl.settingAutoH : ComboSrolling.SelectedIndex = 2
+            Case OBJTabCtl.settingAutoV : ComboSrolling.SelectedIndex = 3
+            Case OBJTabCtl.settingAutoB : ComboSrolling.SelectedIndex = 4
             Case Else : ComboSrolling.SelectedIndex = 1
         End Select
 
@@ -649,15 +649,15 @@ Partial Public Class TabTabCtl
         ' This is the inverse of the mapping in FillTabCtlTab.
         Select Case (ComboSrolling.SelectedIndex)
             Case 0
-                m_tabctl.m_scrolling = "yes"
+                m_tabctl.m_scrolling = OBJTabCtl.settingYes
             Case 1
-                m_tabctl.m_scrolling = "no"
+                m_tabctl.m_scrolling = OBJTabCtl.settingNo
             Case 2
-                m_tabctl.m_scrolling = "autoh"
+                m_tabctl.m_scrolling = OBJTabCtl.settingAutoH
             Case 3
-                m_tabctl.m_scrolling = "autov"
+                m_tabctl.m_scrolling = OBJTabCtl.settingAutoV
             Case 4
-                m_tabctl.m_scrolling = "autob"
+                m_tabctl.m_scrolling = OBJTabCtl.settingAutoB
         End Select
 
         Call UpdatePreview()
