@@ -694,16 +694,14 @@ Inherits CLMManageObject
             Return True
         End If
 
-        Dim dfText As String
         Dim obnames() As String
         Dim i As Integer
 
         m_objectwrp.GetChildsName(obnames)
 
         For i = 0 To obnames.Length - 1
-            dfText = "overflow:hidden;"
             ' Every "overflow:hidden;" in the canvas rule becomes the chosen overflow.
-            strCSSObj = strCSSObj.Replace(dfText, overflow)
+            strCSSObj = strCSSObj.Replace("overflow:hidden;", overflow)
             If obnames(i) = userid Then
                 ' Only the first child canvas starts visible on the page; the others get
                 ' display:none.
@@ -718,17 +716,12 @@ Inherits CLMManageObject
         strCSSObj = strCSSObj.Replace("}", GetPaddingCSSString() & "}")
 
 
-        Dim strRad As String = ""
-        strRad = ""
         ' Without children the background goes into the canvas rule. Otherwise it goes into a
         ' separate "Alpha" layer covering the canvas, with a relatively positioned "NoAlpha" rule.
         If m_objectwrp.ChildCount = 0 Then
             strCSSObj = strCSSObj.Replace("}", bgc & "}")
-            strCSSObj = strCSSObj & strRad
             obj.BaseExportCSSObject(fio, strCSSObj, strCSSFrame, userid, zindex, visible, x, y, w, h)
         Else
-            strCSSObj = strCSSObj & strRad
-
             obj.BaseExportCSSObject(fio, strCSSObj, strCSSFrame, userid, zindex, visible, x, y, w, h)
 
             fio.WriteString("#" & userid & "Alpha {position:absolute;left:0px;top:0px;width:100%;height:100%;" + bgc + "}")
@@ -1548,7 +1541,6 @@ Inherits CLMManageObject
             m_objectwrp.AddChild(canvasname)
             objet.Lock = True
 
-            objcanvas = Nothing
             objcanvas = m_kernelmanage.GetManageObjectFromName(m_kernel, canvasname)
 
             objcanvas.m_BackgroundColor1 = "ARGB:00FFFFFF"
@@ -1624,18 +1616,6 @@ Inherits CLMManageObject
         Dim objet As CLMObject
         Dim obj As String
         Dim idx As Integer
-        Dim headerH As Integer
-        Dim bodyX As Integer
-        Dim bodyY As Integer
-        Dim bodyW As Integer
-        Dim bodyH As Integer
-
-        headerH = m_HeaderHeight
-
-        bodyY = m_BodyY
-        bodyH = m_BodyH
-        bodyX = m_BodyX
-        bodyW = m_BodyW
 
         m_objectwrp.GetChildsName(objectsnamech)
 
@@ -1644,8 +1624,8 @@ Inherits CLMManageObject
             obj = objectsnamech(idx)
             m_kernel.GetObjectFromName(obj, objet)
             If Not objet Is Nothing Then
-                If (objet.x <> bodyX) Or (objet.y <> bodyY) Or (objet.w <> bodyW) Or (objet.h <> bodyH) Then
-                    objet.SetXYWH(bodyX, bodyY, bodyW, bodyH, True)
+                If (objet.x <> m_BodyX) Or (objet.y <> m_BodyY) Or (objet.w <> m_BodyW) Or (objet.h <> m_BodyH) Then
+                    objet.SetXYWH(m_BodyX, m_BodyY, m_BodyW, m_BodyH, True)
                     m_kernel.ReflectSizeChange(obj)
                 End If
             End If
@@ -1723,11 +1703,7 @@ Inherits CLMManageObject
             Return Nothing
         End If
 
-        Dim ob As CLMManageObject = Nothing
-
-        ob = m_kernelmanage.GetManageObjectFromName(m_kernel, obj)
-
-        Return ob
+        Return m_kernelmanage.GetManageObjectFromName(m_kernel, obj)
     End Function
 
     Protected Overrides Sub ApplyPropertyBagToObject(ByRef jsonDataContent As LitJson.JsonData)

@@ -11,6 +11,6 @@ Public Class TabCtlPropertyClass
     Public Sub New(ByVal objet As LMHypKernelWrp10.CLMObject, ByVal manobjet As KernelManageObject.CLMManageObject)
         MyBase.SetObjectBase(objet)
         ' Throws InvalidCastException unless manobjet is actually an OBJTabCtl.
-        m_tabctl = CType(CObj(manobjet), OBJTabCtl)
+        m_tabctl = CType(manobjet, OBJTabCtl)
     End Sub
 End Class

@@ -512,7 +512,6 @@ Partial Public Class TabTabCtl
         m_objwrp.AddChild(name)
         texte = ResMan.GetString("RES_SECTION")
 
-        objcanvas = Nothing
         objcanvas = m_kernelmanage.GetManageObjectFromName(m_kernel, name)
         ' Alpha 00 makes the new section's background fully transparent.
         objcanvas.m_BackgroundColor1 = "ARGB:00FFFFFF"
@@ -811,8 +810,6 @@ Partial Public Class TabTabCtl
     End Sub
 
     Private Sub txtTitle_KeyUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtTitle.KeyUp
-        Dim texte As String
-
         If m_blnInitDone = False Then
             Exit Sub
         End If
@@ -825,24 +822,20 @@ Partial Public Class TabTabCtl
         End If
         If e.KeyCode = Windows.Forms.Keys.Escape Then
             ' Escape restores the stored title of the selected tab.
-            texte = m_tabctl.tabs(m_tabctl.getSelectedTabIndex()).title
-            txtTitle.Text = texte
+            txtTitle.Text = m_tabctl.tabs(m_tabctl.getSelectedTabIndex()).title
             txtTitle.SelectionStart = txtTitle.Text.Length
         End If
     End Sub
 
     Private Sub txtTitle_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTitle.GotFocus
-        Dim texte As String
         ' Each time the box gets focus it reloads the stored title, dropping any text not yet
         ' committed.
-        texte = m_tabctl.tabs(m_tabctl.getSelectedTabIndex()).title
-        txtTitle.Text = texte
+        txtTitle.Text = m_tabctl.tabs(m_tabctl.getSelectedTabIndex()).title
     End Sub
     Private Sub txtTitle_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtTitle.LostFocus
         Dim index As Integer
         Dim objcanvas As LMCanvas.OBJCanvas
         Dim texte As String
-        Dim username As String
         Dim strName As String
         If m_blnInitDone = False Then
             Exit Sub
@@ -853,7 +846,6 @@ Partial Public Class TabTabCtl
         Try
             strName = m_tabctl.getSelectedTabName()
             texte = txtTitle.Text
-            objcanvas = Nothing
             objcanvas = m_kernelmanage.GetManageObjectFromName(m_kernel, strName)
             ' The title is kept both on the canvas (m_Title) and in tabs. The canvas copy decides
             ' whether anything changed, and both copies are updated.
@@ -868,9 +860,8 @@ Partial Public Class TabTabCtl
 
 
             m_tabctl.tabs(index).title = texte
-            username = strName & "  -  " & texte
             ' The row text is replaced in place, without a full refresh, so the selection is kept.
-            ListBox1.Items.Item(index) = username
+            ListBox1.Items.Item(index) = strName & "  -  " & texte
             UpdatePreview()
         Catch
         End Try
@@ -879,7 +870,6 @@ Partial Public Class TabTabCtl
     Private Sub ListBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListBox1.SelectedIndexChanged
 
         Dim strTabObjects() As String
-        Dim texte As String
 
         If m_blnInitDone = False Then
             Exit Sub
@@ -890,8 +880,7 @@ Partial Public Class TabTabCtl
         If ListBox1.SelectedIndex <> -1 And ListBox1.Items.Count > 0 Then
             m_objwrp.GetChildsName(strTabObjects)
             m_tabctl.selectTab(strTabObjects(ListBox1.SelectedIndex))
-            texte = m_tabctl.tabs(ListBox1.SelectedIndex).title
-            txtTitle.Text = texte
+            txtTitle.Text = m_tabctl.tabs(ListBox1.SelectedIndex).title
             m_kernel.RaiseEventObjectMoved(-1)
 
         Else
